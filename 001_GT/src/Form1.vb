@@ -1,0 +1,20 @@
+Option Explicit On
+Imports System
+
+
+Public Class Form1
+
+    Private Sub Form1_Load(ByVal frmForm As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Hide()
+        ' Creating the tuner opens the microphone and starts capture; this form stays hidden.
+        Dim objClsGuitarTuner As New clsGuitarTuner()
+
+    End Sub
+
+    <System.STAThread()> _
+    Shared Sub Main()
+        System.Windows.Forms.Application.Run(My.Forms.Form1)
+
+    End Sub
+
+End Class
