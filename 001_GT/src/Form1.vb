@@ -4,10 +4,16 @@ Imports System
 
 Public Class Form1
 
+    ''' <summary>
+    ''' Held here so that the tuner, and with it the callback that winmm calls, lives as long as
+    ''' the form.
+    ''' </summary>
+    Private objClsGuitarTuner As clsGuitarTuner
+
     Private Sub Form1_Load(ByVal frmForm As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Hide()
         ' Creating the tuner opens the microphone and starts capture; this form stays hidden.
-        Dim objClsGuitarTuner As New clsGuitarTuner()
+        objClsGuitarTuner = New clsGuitarTuner()
 
     End Sub
 

@@ -354,7 +354,7 @@ Friend Class clsGuitarTuner
         For j = 2 To N / 2 + 1
             ind1 = 2 * j - 1
             ind2 = ind1 + 1
-            ind3 = ind4 - ind2
+            ind3 = NP2 + 3 - ind2
             ind4 = ind3 + 1
             wrs = CSng(wr)
             wis = CSng(wi)
