@@ -25,6 +25,11 @@ Public Class frmMain
     Dim strProgress As String
     Dim strWave As String
     Dim imgNt, imgNtDown As Image
+    ''' <summary>
+    ''' The detector that nextBar started. Under Mono a process is named after the runtime that
+    ''' runs it, so GetProcessesByName("GT") does not find gt.exe there.
+    ''' </summary>
+    Dim oDetector As Process
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
@@ -33,6 +38,7 @@ Public Class frmMain
         For Each oProcess In Process.GetProcessesByName("GT")
             oProcess.Kill()
         Next oProcess
+        If oDetector IsNot Nothing AndAlso Not oDetector.HasExited Then oDetector.Kill()
 
     End Sub
 
@@ -56,9 +62,10 @@ Public Class frmMain
         For Each oProcess In Process.GetProcessesByName("GT")
             oProcess.Kill()
         Next oProcess
+        If oDetector IsNot Nothing AndAlso Not oDetector.HasExited Then oDetector.Kill()
 
         ' Process.Start throws if gt.exe cannot be found.
-        Process.Start("gt.exe")
+        oDetector = Process.Start("gt.exe")
 
         iCurrent = -1
         Dim strLast As String = ""
@@ -684,7 +691,7 @@ restart:
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        If Not strWave = "" Then My.Computer.Audio.Play(strWave, AudioPlayMode.Background)
+        If Not strWave = "" Then My.Computer.Audio.Play(My.Resources.ResourceManager.GetStream("_" & strWave), AudioPlayMode.Background)
 
     End Sub
 
