@@ -56,8 +56,7 @@ static waveCallbackProc callback;
 static int32_t instance, bytesPerSec;
 static unsigned char *samples;
 static long sampleCount, position;
-/* Copies of the queued headers, oldest first: the caller's own header may be moved by its
-   runtime once the call returns, while lpData stays put. */
+/* Copies of the queued headers, oldest first; each one's lpData is the buffer to fill. */
 static WAVEHDR queue[QUEUE_SIZE];
 static int queueHead, queueCount;
 

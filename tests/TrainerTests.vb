@@ -134,9 +134,7 @@ Public Class ReplayTests
     Public Sub ReplayLeavesTheTrainerRunning()
         Using trainer As Process = Process.Start("MusikallNots.exe")
             Try
-                ' The detector's window opens where the trainer's does, so the trainer is moved aside.
-                Process.Start("xdotool", "search --sync --onlyvisible --name ^>$ sleep 1 search --onlyvisible --name ""^Musikall Nots!$"" windowmove %1 400 0 mousemove 0 0 " &
-                              "search --onlyvisible --name ^>$ mousemove --window %1 5 5 click 1").WaitForExit()
+                Process.Start("xdotool", "search --sync --onlyvisible --name ^>$ sleep 1 mousemove --window %1 5 5 click 1").WaitForExit()
                 Assert.False(trainer.WaitForExit(2000))
             Finally
                 Process.Start("pkill", "-P " & trainer.Id).WaitForExit()

@@ -38,7 +38,7 @@ Friend Class clsGuitarTuner
     Public Structure WAVEINCAPS
         Dim wMid As Short
         Dim wPid As Short
-        Dim vDriverVersion As Long
+        Dim vDriverVersion As Integer
         <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=32)> Dim szpName() As Char
         Dim dwFormats As Integer
         Dim wChannels As Short
@@ -70,12 +70,16 @@ Friend Class clsGuitarTuner
     Dim gfx As Graphics
 
     Private waveHeader(NUMBER_OF_BUFFERS - 1) As WAVEHDR
+    ''' <summary>
+    ''' Pins waveHeader while the device holds the headers' addresses.
+    ''' </summary>
+    Private headerHandle As System.Runtime.InteropServices.GCHandle
 
     Private waveInHandle As Integer
 
     Private bytes(BUFFER_SIZE - 1) As Byte
     ''' <summary>
-    ''' The transform routines use this array 1-based: samples sit in 1..8191 and index 0 is never
+    ''' The transform routines use this array 1-based: samples sit in 1..8192 and index 0 is never
     ''' read.
     ''' </summary>
     Private Doubles(BUFFER_SIZE) As Double
@@ -110,7 +114,7 @@ Friend Class clsGuitarTuner
     Public Declare Function GlobalLock Lib "kernel32" (ByVal addr As Integer) As Integer
     Public Declare Function GlobalFree Lib "kernel32" (ByVal addr As Integer) As Integer
     Public Declare Function waveInGetErrorText Lib "winmm.dll" Alias "waveInGetErrorTextA" (ByVal err As Integer, ByVal lpText As String, ByVal uSize As Integer) As Integer
-    Public Declare Function waveInUnprepareHeader Lib "winmm.dll" (ByVal hWaveIn As Integer, ByVal lpWaveInHdr As WAVEHDR, ByVal uSize As Integer) As Integer
+    Public Declare Function waveInUnprepareHeader Lib "winmm.dll" (ByVal hWaveIn As Integer, ByRef lpWaveInHdr As WAVEHDR, ByVal uSize As Integer) As Integer
 
     ''' <summary>
     ''' Must match the winmm callback signature; for WIM_DATA the fourth argument is the header of
@@ -165,6 +169,7 @@ Friend Class clsGuitarTuner
             waveHeader(ind).dwLoops = 0
         Next
 
+        headerHandle = System.Runtime.InteropServices.GCHandle.Alloc(waveHeader, System.Runtime.InteropServices.GCHandleType.Pinned)
         For ind = 0 To NUMBER_OF_BUFFERS - 1
             ' A header must be prepared before it can be queued. Both buffers are queued before
             ' capture starts so the driver has two to fill.
@@ -199,6 +204,7 @@ Friend Class clsGuitarTuner
             Call handlePotentialError(result)
             GlobalFree(bufferAddress(ind))
         Next ind
+        headerHandle.Free()
 
         waveInClose(waveInHandle)
     End Sub
@@ -266,11 +272,12 @@ Friend Class clsGuitarTuner
 
     Private Sub StartFFT()
         Dim ind As Integer
+        gfx.Dispose()
         gfx = frmForm.CreateGraphics
-        For ind = 1 To BUFFER_SIZE - 1
+        For ind = 1 To BUFFER_SIZE
             ' 8-bit PCM is unsigned with silence at 128; subtracting 128 gives signed values
             ' -128..127.
-            Doubles(ind) = CDbl(bytes(ind) - 128)
+            Doubles(ind) = CDbl(bytes(ind - 1) - 128)
 
         Next ind
 
@@ -620,8 +627,8 @@ Friend Class clsGuitarTuner
         End If
 
 
-        ' B − Int(B) lies in 0..1, so offset lies in -0.5..0.5.
-        offset = B - Int(B) - 0.5
+        ' Int(B + 0.5) is B rounded as note was, so offset lies in -0.5..0.5 and is 0 on a note.
+        offset = B - Int(B + 0.5)
 
         rColor = System.Drawing.SystemColors.ControlLight
         brush = New SolidBrush(rColor)
