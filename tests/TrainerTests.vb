@@ -73,6 +73,12 @@ Public Class TrainerTests
         For Each note As String In NextBars()
             Assert.Contains(note, {"E0", "A0", "D0", "G1", "B1", "E2"})
         Next
+
+        ' With no box ticked at all, open strings are played; no pick could be kept otherwise.
+        CType(form.Controls("cb1"), CheckBox).Checked = False
+        CType(form.Controls("cbOpen"), CheckBox).Checked = False
+        Assert.True(Threading.Tasks.Task.Run(Sub() Run("nextBar")).Wait(10000))
+        Assert.True(CType(form.Controls("cbOpen"), CheckBox).Checked)
     End Sub
 
     <Fact>

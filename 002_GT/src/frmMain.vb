@@ -67,6 +67,10 @@ Public Class frmMain
         ' Process.Start throws if gt.exe cannot be found.
         oDetector = Process.Start("gt.exe")
 
+        ' With no string box checked, only open strings can be played, as in nextNote.
+        If Not cb6.Checked And Not cb5.Checked And Not cb4.Checked And Not cb3.Checked _
+                And Not cb2.Checked And Not cb1.Checked Then cbOpen.Checked = True
+
         iCurrent = -1
         Dim strLast As String = ""
 
@@ -139,9 +143,7 @@ restart:
                 ' Check nt = 6
 
                 If Not cbOpen.Checked Then
-                    ' A letter and band pair is kept if any checked string can reach it. With
-                    ' every string box and Open unchecked, no pick is accepted and the restart
-                    ' loop never ends.
+                    ' A letter and band pair is kept if any checked string can reach it.
                     If cb6.Checked And strSt = "0" Then a = True
 
                     ' Check nt = 5
@@ -330,12 +332,13 @@ restart:
             ' is at x 216 and row 8 at 278.
             If i < 8 Then x = (i + 1) * 27 Else x = (i + 1) * 27 + 35
 
-            ' Paint sets strProgress and plays the sound for the row at iProgress, so every
-            ' repaint replays it, including one caused by uncovering the window.
+            ' Paint sets strProgress for the row at iProgress and plays its sound once: a
+            ' repaint on the same row, such as on uncovering the window, finds it already set.
             If i = iProgress Then
+                Dim bNew As Boolean = strProgress <> Nts(i, 0)
                 strProgress = Nts(i, 0)
                 gBMP.DrawRectangle(Pens.BlueViolet, x - 2, 0, 16, 141)
-                Call playWave()
+                If bNew Then Call playWave()
             End If
 
             If Not Nts(i, 0) = "" Then
