@@ -10,7 +10,7 @@ Public Class Form1
     ''' </summary>
     Private objClsGuitarTuner As clsGuitarTuner
 
-    Private Sub Form1_Load(ByVal frmForm As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Hidden once the show that raised Load is done, since that show would undo a Hide here.
         Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
         ' Creating the tuner opens the microphone and starts capture; this form stays hidden.

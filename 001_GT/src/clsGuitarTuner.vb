@@ -135,7 +135,7 @@ Friend Class clsGuitarTuner
         frmForm.Hide()
     End Sub
 
-    Private Sub openWaveDevice(ByVal devName As Integer)
+    Private Sub openWaveDevice(ByVal deviceID As Integer)
         bmp = New Bitmap(frmForm.Width, frmForm.Height, frmForm.CreateGraphics)
         gfx = Graphics.FromImage(bmp)
 
@@ -219,11 +219,10 @@ Friend Class clsGuitarTuner
             errorText = Space(256)
             waveInGetErrorText(result, errorText, Len(errorText))
             errorText = Trim(Replace(errorText, vbNullChar, ""))
-            MsgBox(errorText, 48, "Error")
-            ' 4 shows Yes/No buttons and 6 is Yes; End stops the process at once, without closing
-            ' forms.
-            response = MsgBox("Quit?", 4)
-            If response = 6 Then
+            MsgBox(errorText, MsgBoxStyle.Exclamation, "Error")
+            ' End stops the process at once, without closing forms.
+            response = MsgBox("Quit?", MsgBoxStyle.YesNo)
+            If response = MsgBoxResult.Yes Then
                 End
             End If
         End If
@@ -277,7 +276,7 @@ Friend Class clsGuitarTuner
         For ind = 1 To BUFFER_SIZE
             ' 8-bit PCM is unsigned with silence at 128; subtracting 128 gives signed values
             ' -128..127.
-            Doubles(ind) = CDbl(bytes(ind - 1) - 128)
+            Doubles(ind) = bytes(ind - 1) - 128
 
         Next ind
 
@@ -341,7 +340,7 @@ Friend Class clsGuitarTuner
 
         If Isign = 1 Then
             C2 = -0.5
-            Call PlotIt(N, 1)
+            Call ComplexFFT(N, 1)
         Else
             C2 = 0.5
             theta = -theta
@@ -388,17 +387,17 @@ Friend Class clsGuitarTuner
             Doubles(1) = C1 * (h1r + Doubles(2))
             Doubles(2) = C1 * (h1r - Doubles(2))
 
-            Call PlotIt(N, -1)
+            Call ComplexFFT(N, -1)
 
         End If
 
     End Sub
 
     ''' <summary>
-    ''' In-place complex transform of PB values stored interleaved in Doubles(1..2·PB). PB must be a
-    ''' power of two, and Isign sets the direction through the sign of Theta.
+    ''' In-place complex transform of numPoints values stored interleaved in Doubles(1..2·numPoints).
+    ''' numPoints must be a power of two, and Isign sets the direction through the sign of Theta.
     ''' </summary>
-    Public Sub PlotIt(ByVal PB As Long, ByVal Isign As Integer)
+    Public Sub ComplexFFT(ByVal numPoints As Long, ByVal Isign As Integer)
 
         Dim n As Long
         Dim mmax As Long
@@ -415,7 +414,7 @@ Friend Class clsGuitarTuner
         Dim Tempr As Double
         Dim Tempi As Double
 
-        n = 2 * PB
+        n = 2 * numPoints
         j = 1
 
         ' Bit-reversal reordering: j tracks the reversed position of i, and swapping only when j >
@@ -515,8 +514,8 @@ Friend Class clsGuitarTuner
         ' Starting at bin 1 means the packed zero-frequency slot ymod(1) is never chosen. A
         ' smaller yv means a larger magnitude, and the first strongest bin wins ties.
         For i = 1 To CurSamp - 1
-            j = CSng(Math.Log(i / (f * 0.964615822#)) * ypm)
-            yv = CSng(ypmax - (ymod(i + 1) * ypi))
+            j = Math.Log(i / (f * 0.964615822#)) * ypm
+            yv = ypmax - (ymod(i + 1) * ypi)
 
             If yv < maxY Then
                 maxY = yv
@@ -536,7 +535,7 @@ Friend Class clsGuitarTuner
     Public Sub findNote(ByVal X As Double)
 
         Dim note, numNote As Integer
-        Dim B, C1 As Single
+        Dim B As Single
         Dim offset As Double
         Dim sign As Boolean
         Dim strNote As String = ""
@@ -546,7 +545,7 @@ Friend Class clsGuitarTuner
         Dim brush As Brush
         Dim q As Integer
         Dim displayNote As String
-        Dim x3, x4, x5, xNote As Single
+        Dim xCenter, xRight, xLeft, xNote As Single
         Dim newX As Double
         Dim f As Font
         '-----------------------------------------------------------------------
@@ -561,11 +560,10 @@ Friend Class clsGuitarTuner
             sign = False
         End If
 
-        C1 = B
         more = 5
 
-        note = CInt(Int(C1))
-        If C1 - note >= 0.5 Then
+        note = CInt(Int(B))
+        If B - note >= 0.5 Then
             note = note + 1
         End If
 
@@ -621,7 +619,7 @@ Friend Class clsGuitarTuner
         ' Only octave 3 and above is stored; lower readings clear the saved note. This runs for
         ' every buffer.
         If more > 2 Then
-            SaveSetting("GT", "Note", "Note", strNote.ToString)
+            SaveSetting("GT", "Note", "Note", strNote)
         Else
             SaveSetting("GT", "Note", "Note", "")
         End If
@@ -634,12 +632,11 @@ Friend Class clsGuitarTuner
         brush = New SolidBrush(rColor)
         gfx.FillRectangle(brush, New Rectangle(TUNER_X, TUNER_Y, TUNER_WIDTH, TUNER_HEIGHT))
 
-        ' Light top and left edges with dark bottom and right edges give a raised frame. 17 +
-        ' TUNER_WIDTH is the right edge, TUNER_X + TUNER_WIDTH.
-        gfx.DrawLine(New Pen(adjustColor(rColor, 50), 2.0F), TUNER_X, TUNER_Y, 17 + TUNER_WIDTH, TUNER_Y)
+        ' Light top and left edges with dark bottom and right edges give a raised frame.
+        gfx.DrawLine(New Pen(adjustColor(rColor, 50), 2.0F), TUNER_X, TUNER_Y, TUNER_X + TUNER_WIDTH, TUNER_Y)
         gfx.DrawLine(New Pen(adjustColor(rColor, 50), 2.0F), TUNER_X, TUNER_Y, TUNER_X, TUNER_Y + TUNER_HEIGHT)
-        gfx.DrawLine(New Pen(adjustColor(rColor, -30), 2.0F), TUNER_X, TUNER_Y + TUNER_HEIGHT, 17 + TUNER_WIDTH, TUNER_Y + TUNER_HEIGHT)
-        gfx.DrawLine(New Pen(adjustColor(rColor, -30), 2.0F), 17 + TUNER_WIDTH, TUNER_Y, 17 + TUNER_WIDTH, TUNER_Y + TUNER_HEIGHT)
+        gfx.DrawLine(New Pen(adjustColor(rColor, -30), 2.0F), TUNER_X, TUNER_Y + TUNER_HEIGHT, TUNER_X + TUNER_WIDTH, TUNER_Y + TUNER_HEIGHT)
+        gfx.DrawLine(New Pen(adjustColor(rColor, -30), 2.0F), TUNER_X + TUNER_WIDTH, TUNER_Y, TUNER_X + TUNER_WIDTH, TUNER_Y + TUNER_HEIGHT)
 
         ' simple sliding utility:
         ' Upper Rectangle:
@@ -656,21 +653,21 @@ Friend Class clsGuitarTuner
         gfx.DrawLine(New Pen(adjustColor(rColor, 50), 1.0F), TUNER_WIDTH - 43, 35, TUNER_WIDTH - 43, 85)
 
         ' vertical tickers:
-        x3 = CSng(224.5)
+        xCenter = 224.5
         ' Needle x = 224.5 + offset × 355, which spans 47..402, the positions of the two outer
         ' ticks.
-        xNote = CSng(x3 + (offset * 355))
-        x4 = CSng(402.0)
-        x5 = CSng(47.0)
+        xNote = xCenter + (offset * 355)
+        xRight = 402.0
+        xLeft = 47.0
         tColor = adjustColor(System.Drawing.SystemColors.Highlight, 30)  ' blueish
 
-        gfx.DrawLine(New Pen(tColor), x5, 60, x5, 80)
-        gfx.DrawLine(New Pen(tColor), x4, 60, x4, 80)
-        gfx.DrawLine(New Pen(tColor), x3, 60, x3, 80)
+        gfx.DrawLine(New Pen(tColor), xLeft, 60, xLeft, 80)
+        gfx.DrawLine(New Pen(tColor), xRight, 60, xRight, 80)
+        gfx.DrawLine(New Pen(tColor), xCenter, 60, xCenter, 80)
 
 
         Dim z As Single
-        z = CSng(8.875)
+        z = 8.875
         ' 41 ticks spaced 8.875 apart: 47 + 40 × 8.875 = 402, the same range the needle covers.
         For q = 0 To 40
             gfx.DrawLine(New Pen(tColor), 47 + (q * z), 70, 47 + (q * z), 80)
