@@ -54,7 +54,7 @@ Public Class frmMain
         ' Decimal keeps sums of 0.125 and 0.25 exact, so the test for exactly 1 ends the bar.
         Dim dblDuration, dblNtLength As Decimal
         Dim c, k As Short
-        Dim a As Boolean
+        Dim bPlayable As Boolean
 
         ' Kills any running detector and starts a fresh one for each bar, so only one instance
         ' runs.
@@ -112,7 +112,7 @@ Public Class frmMain
 restart:
                 ' Next create a random letter but don't repeat last letter AND it MUST be playable
 
-                a = False
+                bPlayable = False
 
                 ' Band 0, 1 or 2; each band holds the letters E to D.
                 Dim strSt As String = CInt(Int(3 * Rnd())).ToString  ' String (0, 1 or 2)
@@ -144,44 +144,44 @@ restart:
 
                 If Not cbOpen.Checked Then
                     ' A letter and band pair is kept if any checked string can reach it.
-                    If cb6.Checked And strSt = "0" Then a = True
+                    If cb6.Checked And strSt = "0" Then bPlayable = True
 
                     ' Check nt = 5
 
-                    If cb5.Checked And strSt = "0" And InStr("A B C D", strLast) > 0 Then a = True
-                    If cb5.Checked And strSt = "1" And InStr("E F G", strLast) > 0 Then a = True
+                    If cb5.Checked And strSt = "0" And InStr("A B C D", strLast) > 0 Then bPlayable = True
+                    If cb5.Checked And strSt = "1" And InStr("E F G", strLast) > 0 Then bPlayable = True
 
                     ' Check nt = 4
 
-                    If cb4.Checked And strSt = "0" And InStr("D", strLast) > 0 Then a = True
-                    If cb4.Checked And strSt = "1" And InStr("E F G A B C", strLast) > 0 Then a = True
+                    If cb4.Checked And strSt = "0" And InStr("D", strLast) > 0 Then bPlayable = True
+                    If cb4.Checked And strSt = "1" And InStr("E F G A B C", strLast) > 0 Then bPlayable = True
 
                     ' Check nt = 3
 
-                    If cb3.Checked And strSt = "1" And InStr("G A B C D", strLast) > 0 Then a = True
-                    If cb3.Checked And strSt = "2" And InStr("E F", strLast) > 0 Then a = True
+                    If cb3.Checked And strSt = "1" And InStr("G A B C D", strLast) > 0 Then bPlayable = True
+                    If cb3.Checked And strSt = "2" And InStr("E F", strLast) > 0 Then bPlayable = True
 
                     ' Check nt = 2
 
-                    If cb2.Checked And strSt = "1" And InStr("B C D", strLast) > 0 Then a = True
-                    If cb2.Checked And strSt = "2" And InStr("E F G A", strLast) > 0 Then a = True
+                    If cb2.Checked And strSt = "1" And InStr("B C D", strLast) > 0 Then bPlayable = True
+                    If cb2.Checked And strSt = "2" And InStr("E F G A", strLast) > 0 Then bPlayable = True
 
                     ' Check nt = 1
 
-                    If cb1.Checked And strSt = "2" Then a = True
+                    If cb1.Checked And strSt = "2" Then bPlayable = True
                 Else    ' Only open strings
                     ' Open only accepts the six open-string notes: E, A and D in band 0, G and B
                     ' in band 1, and E in band 2.
                     If strSt = "0" And InStr("E A D", strLast) > 0 Then
-                        a = True
+                        bPlayable = True
                     ElseIf strSt = "1" And InStr("G B", strLast) > 0 Then
-                        a = True
+                        bPlayable = True
                     ElseIf strSt = "2" And InStr("E", strLast) > 0 Then
-                        a = True
+                        bPlayable = True
                     End If
                 End If
 
-                If Not a Then GoTo restart   ' Start over
+                If Not bPlayable Then GoTo restart   ' Start over
 
                 ' Stored only after acceptance, so rejected picks don't change the letter that
                 ' must not repeat.
@@ -476,11 +476,11 @@ restart:
 
         ' GetSetting reads the detector's latest note from the current user's VB and VBA program
         ' settings in the registry; it returns "" when the key is missing.
-        Dim a As String = GetSetting("GT", "Note", "Note", "")
-        lblNote.Text = a
+        Dim strNote As String = GetSetting("GT", "Note", "Note", "")
+        lblNote.Text = strNote
         ' Only the letter is compared, not the band, so the same letter in any octave advances. On
         ' a blank row strProgress is empty, so an empty detector value also advances.
-        If strProgress = a Then
+        If strProgress = strNote Then
             strProgress = ""
             iProgress += 1
             If iProgress > iCurrent Then
@@ -523,7 +523,7 @@ restart:
         ' Rotate the string and only here may it be "open string only"
 
         iCurrent += 1
-        Dim a As Boolean
+        Dim bPlayable As Boolean
 
         ' Wrapping back to row 0 also kills the detector.
         If iCurrent > 7 Then
@@ -563,42 +563,42 @@ restart:
         ' Check nt = 6
 
         If Not cbOpen.Checked Then
-            If cb6.Checked And strNt = "0" Then a = True
+            If cb6.Checked And strNt = "0" Then bPlayable = True
 
             ' Check nt = 5
 
-            If cb5.Checked And strNt = "0" And InStr("A B C D", Nts(iCurrent, 0)) > 0 Then a = True
-            If cb5.Checked And strNt = "1" And InStr("E F G", Nts(iCurrent, 0)) > 0 Then a = True
+            If cb5.Checked And strNt = "0" And InStr("A B C D", Nts(iCurrent, 0)) > 0 Then bPlayable = True
+            If cb5.Checked And strNt = "1" And InStr("E F G", Nts(iCurrent, 0)) > 0 Then bPlayable = True
 
             ' Check nt = 4
 
-            If cb4.Checked And strNt = "0" And InStr("D", Nts(iCurrent, 0)) > 0 Then a = True
-            If cb4.Checked And strNt = "1" And InStr("E F G A B C", Nts(iCurrent, 0)) > 0 Then a = True
+            If cb4.Checked And strNt = "0" And InStr("D", Nts(iCurrent, 0)) > 0 Then bPlayable = True
+            If cb4.Checked And strNt = "1" And InStr("E F G A B C", Nts(iCurrent, 0)) > 0 Then bPlayable = True
 
             ' Check nt = 3
 
-            If cb3.Checked And strNt = "1" And InStr("G A B C D", Nts(iCurrent, 0)) > 0 Then a = True
-            If cb3.Checked And strNt = "2" And InStr("E F", Nts(iCurrent, 0)) > 0 Then a = True
+            If cb3.Checked And strNt = "1" And InStr("G A B C D", Nts(iCurrent, 0)) > 0 Then bPlayable = True
+            If cb3.Checked And strNt = "2" And InStr("E F", Nts(iCurrent, 0)) > 0 Then bPlayable = True
 
             ' Check nt = 2
 
-            If cb2.Checked And strNt = "1" And InStr("B C D", Nts(iCurrent, 0)) > 0 Then a = True
-            If cb2.Checked And strNt = "2" And InStr("E F G A", Nts(iCurrent, 0)) > 0 Then a = True
+            If cb2.Checked And strNt = "1" And InStr("B C D", Nts(iCurrent, 0)) > 0 Then bPlayable = True
+            If cb2.Checked And strNt = "2" And InStr("E F G A", Nts(iCurrent, 0)) > 0 Then bPlayable = True
 
             ' Check nt = 1
 
-            If cb1.Checked And strNt = "2" Then a = True
+            If cb1.Checked And strNt = "2" Then bPlayable = True
         Else    ' Only open strings
             If strNt = "0" And InStr("E A D", Nts(iCurrent, 0)) > 0 Then
-                a = True
+                bPlayable = True
             ElseIf strNt = "1" And InStr("G B", Nts(iCurrent, 0)) > 0 Then
-                a = True
+                bPlayable = True
             ElseIf strNt = "2" And InStr("E", Nts(iCurrent, 0)) > 0 Then
-                a = True
+                bPlayable = True
             End If
         End If
 
-        If Not a Then GoTo restart
+        If Not bPlayable Then GoTo restart
 
         lblPrev.Text = strPrev
         iLast = j
